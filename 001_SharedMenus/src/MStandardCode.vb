@@ -57,12 +57,12 @@ Module MStandardCode
         ' is skipped. With no properties at all, the result is "\".
         For iCount = 0 To 3
             Try
-                sPath = sPath & CType(wkbWorkbook.CustomDocumentProperties("_AssemblyLocation" & CStr(iCount)), Microsoft.Office.Core.DocumentProperty).Value
+                sPath = sPath & wkbWorkbook.CustomDocumentProperties("_AssemblyLocation" & CStr(iCount)).Value
             Catch ex As Exception
 
             End Try
             Try
-                sName = sName & CType(wkbWorkbook.CustomDocumentProperties("_AssemblyName" & CStr(iCount)), Microsoft.Office.Core.DocumentProperty).Value
+                sName = sName & wkbWorkbook.CustomDocumentProperties("_AssemblyName" & CStr(iCount)).Value
             Catch ex As Exception
             End Try
         Next iCount

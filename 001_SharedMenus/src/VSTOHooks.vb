@@ -11,8 +11,8 @@ Public Class VSTOHooks
     ''' </summary>
     Public Sub _Startup(ByVal application As Object, ByVal workbook As Object)
 
-        MGlobals.ExcelApp = New CExcelApp(CType(application, Excel.Application))
-        MGlobals.ThisWorkbook = New CThisWorkbook(CType(workbook, Excel.Workbook))
+        MGlobals.ExcelApp = New CExcelApp(application)
+        MGlobals.ThisWorkbook = New CThisWorkbook(workbook)
 
     End Sub
 
