@@ -22,7 +22,7 @@ Public Class CMigratedCode
     End Sub
 
     Public Sub VSTOProc(ByVal sText As String)
-        MsgBox("In VSTO Procedure.  Message is:" & Chr(10) & sText)
+        MsgBox("In VSTO Procedure.  Message is:" & vbLf & sText)
     End Sub
 
 End Class
